@@ -60,13 +60,19 @@ Namespace Global.Gif.Components
                 frame = Image.Load(Of Rgba32)(png)
             End Using
 
+            Dim added As ImageFrame(Of Rgba32)
             If m_Image Is Nothing Then
                 m_Image = frame
-                m_Image.Frames.RootFrame.Metadata.GetGifMetadata().FrameDelay = m_Delay
+                added = m_Image.Frames.RootFrame
             Else
-                m_Image.Frames.AddFrame(frame.Frames.RootFrame).Metadata.GetGifMetadata().FrameDelay = m_Delay
+                added = m_Image.Frames.AddFrame(frame.Frames.RootFrame)
                 frame.Dispose()
             End If
+            ' Each frame clears the canvas when its delay ends, so a smaller frame never shows the one
+            ' before it.
+            Dim metadata As GifFrameMetadata = added.Metadata.GetGifMetadata()
+            metadata.FrameDelay = m_Delay
+            metadata.DisposalMethod = GifDisposalMethod.RestoreToBackground
         End Sub
 
         ''' <summary>Builds one colour table from every sampled pixel, writes the GIF and closes the file.</summary>

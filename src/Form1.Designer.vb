@@ -141,7 +141,7 @@ Partial Class Form1
         'SaveFileDialog1
         '
         Me.SaveFileDialog1.DefaultExt = "gif"
-        Me.SaveFileDialog1.Filter = "GIF file|*gif"
+        Me.SaveFileDialog1.Filter = "GIF file|*.gif"
         Me.SaveFileDialog1.Title = "Save as..."
         '
         'Panel1

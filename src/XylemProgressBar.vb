@@ -174,6 +174,7 @@ Public Class XylemProgressBar
                 Invalidate()
             ElseIf value < m_MinValue Then
                 m_Value = m_MinValue
+                Invalidate()
             Else
                 m_Value = value
                 Invalidate()
@@ -190,11 +191,12 @@ Public Class XylemProgressBar
         Set(ByVal value As Decimal)
 
             m_MinValue = value
-            ' Raising the minimum above Value moves Value up. Otherwise, a minimum above MaxValue
-            ' lifts MaxValue to match.
+            ' Raising the minimum above Value moves Value up, and a minimum above MaxValue lifts
+            ' MaxValue to match.
             If m_MinValue > m_Value Then
                 m_Value = m_MinValue
-            ElseIf m_MinValue > m_MaxValue Then
+            End If
+            If m_MinValue > m_MaxValue Then
                 m_MaxValue = m_MinValue
             End If
             Invalidate()

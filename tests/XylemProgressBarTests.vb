@@ -1,0 +1,30 @@
+Imports AnimateGIF
+Imports Xunit
+
+Public Class XylemProgressBarTests
+
+    <Fact>
+    Public Sub ValueStaysBetweenMinValueAndMaxValue()
+        Using bar As New XylemProgressBar()
+            Dim repaints As Integer = 0
+            Dim handle As IntPtr = bar.Handle
+            AddHandler bar.Invalidated, Sub() repaints += 1
+
+            bar.Value = 150
+            Assert.Equal(100D, bar.Value)
+            bar.Value = -5
+            Assert.Equal(0D, bar.Value)
+            Assert.Equal(2, repaints)
+
+            bar.Value = 10
+            bar.MinValue = 20
+            Assert.Equal(20D, bar.Value)
+            bar.MinValue = 150
+            Assert.Equal({150D, 150D}, {bar.Value, bar.MaxValue})
+
+            bar.MinValue = 0
+            bar.MaxValue = 30
+            Assert.Equal(150D, bar.MaxValue)
+        End Using
+    End Sub
+End Class

@@ -27,6 +27,11 @@ Partial Public Class Form1
     End Sub
  
     Private Sub setStatus(ByVal message As String)
+        ' The worker thread hands the text on to the thread that owns the label.
+        If InvokeRequired Then
+            Invoke(New Action(Of String)(AddressOf setStatus), message)
+            Return
+        End If
         statusLabel.Text = message
     End Sub
 
@@ -143,7 +148,7 @@ Partial Public Class Form1
 
         Dim gifEncoder As New Gif.Components.AnimatedGifEncoder
         ' The output file is opened here, before any frame is checked, so each cancellation path
-        ' deletes it.
+        ' closes it with Finish and deletes it.
         gifEncoder.Start(filename)
         gifEncoder.SetDelay(NumericUpDown1.Value)
         ' The encoder treats smaller numbers as finer colour sampling, so the slider is inverted.
@@ -162,25 +167,31 @@ Partial Public Class Form1
         Dim i As Integer
         i = 0
 
-        XylemProgressBar2.MaxValue = listCount
-        ' The top bar spans three phases. Checking fills listCount/20, measuring fills another
-        ' listCount/20, and encoding fills listCount. For example, 40 frames give a maximum of 2 +
-        ' 2 + 40 = 44.
-        XylemProgressBar1.MaxValue = listCount + (listCount / 20) + (listCount / 20)
+        ' The controls belong to the UI thread, so the worker changes them through Invoke.
+        Invoke(New MethodInvoker(Sub()
+            XylemProgressBar2.MaxValue = listCount
+            ' The top bar spans three phases. Checking fills listCount/20, measuring fills another
+            ' listCount/20, and encoding fills listCount. For example, 40 frames give a maximum of 2 +
+            ' 2 + 40 = 44.
+            XylemProgressBar1.MaxValue = listCount + (listCount / 20) + (listCount / 20)
+        End Sub))
 
         ' Every frame is checked again here, and the first one that is missing or unreadable stops
         ' the work.
         For Each file As String In lstFrames.Items
             If BackgroundWorker1.CancellationPending Then
+                gifEncoder.Finish()
                 My.Computer.FileSystem.DeleteFile(filename)
 
-                lstFrames.Enabled = True
-                Button1.Enabled = True
-                Button2.Enabled = True
-                CheckBox1.Enabled = True
-                NumericUpDown1.Enabled = True
-                btnAnimate.Text = "Animate"
-                TrackBar1.Enabled = True
+                Invoke(New MethodInvoker(Sub()
+                    lstFrames.Enabled = True
+                    Button1.Enabled = True
+                    Button2.Enabled = True
+                    CheckBox1.Enabled = True
+                    NumericUpDown1.Enabled = True
+                    btnAnimate.Text = "Animate"
+                    TrackBar1.Enabled = True
+                End Sub))
                 setStatus("Idle.")
                 BackgroundWorker1.Dispose()
                 Exit Sub
@@ -188,16 +199,21 @@ Partial Public Class Form1
 
             setStatus("Checking image " & i + 1 & "/" & listCount & " ...")
 
+            ' A frame that fails says so and cancels, so the next cancellation check cleans up.
             If Not ImageChecker.IsValidImage(file) Then
-                Exit Sub
+                Invoke(New MethodInvoker(Sub() MsgBox("Could not read " & file & ".", MsgBoxStyle.Critical, "Error")))
+                BackgroundWorker1.CancelAsync()
             Else
                 If Not FileIO.FileSystem.FileExists(file) Then
-                    Exit Sub
+                    Invoke(New MethodInvoker(Sub() MsgBox("Could not read " & file & ".", MsgBoxStyle.Critical, "Error")))
+                    BackgroundWorker1.CancelAsync()
                 Else
                     i += 1
 
-                    XylemProgressBar2.Value = i
-                    XylemProgressBar1.Value = i / 20
+                    Invoke(New MethodInvoker(Sub()
+                        XylemProgressBar2.Value = i
+                        XylemProgressBar1.Value = i / 20
+                    End Sub))
                 End If
             End If
         Next
@@ -211,15 +227,18 @@ Partial Public Class Form1
         ' 300x200 and 250x400 give 300x400.
         Do While i < listCount
             If BackgroundWorker1.CancellationPending Then
+                gifEncoder.Finish()
                 My.Computer.FileSystem.DeleteFile(filename)
 
-                lstFrames.Enabled = True
-                Button1.Enabled = True
-                Button2.Enabled = True
-                CheckBox1.Enabled = True
-                NumericUpDown1.Enabled = True
-                btnAnimate.Text = "Animate"
-                TrackBar1.Enabled = True
+                Invoke(New MethodInvoker(Sub()
+                    lstFrames.Enabled = True
+                    Button1.Enabled = True
+                    Button2.Enabled = True
+                    CheckBox1.Enabled = True
+                    NumericUpDown1.Enabled = True
+                    btnAnimate.Text = "Animate"
+                    TrackBar1.Enabled = True
+                End Sub))
                 setStatus("Idle.")
                 BackgroundWorker1.Dispose()
                 Exit Sub
@@ -241,9 +260,11 @@ Partial Public Class Form1
             i += 1
             img = Nothing
 
-            ' Measuring starts where checking ended, at listCount/20.
-            XylemProgressBar1.Value = (i / 20) + (listCount / 20)
-            XylemProgressBar2.Value = i
+            Invoke(New MethodInvoker(Sub()
+                ' Measuring starts where checking ended, at listCount/20.
+                XylemProgressBar1.Value = (i / 20) + (listCount / 20)
+                XylemProgressBar2.Value = i
+            End Sub))
         Loop
 
         ' The encoder fixes the frame size when the first frame is added, so this must come before
@@ -251,19 +272,22 @@ Partial Public Class Form1
         gifEncoder.SetSize(width, height)
 
         i = 0
-        XylemProgressBar2.Value = 0
+        Invoke(New MethodInvoker(Sub() XylemProgressBar2.Value = 0))
         setStatus("Starting image processing...")
         Do While i < listCount
             If BackgroundWorker1.CancellationPending Then
+                gifEncoder.Finish()
                 My.Computer.FileSystem.DeleteFile(filename)
 
-                lstFrames.Enabled = True
-                Button1.Enabled = True
-                Button2.Enabled = True
-                CheckBox1.Enabled = True
-                NumericUpDown1.Enabled = True
-                btnAnimate.Text = "Animate"
-                TrackBar1.Enabled = True
+                Invoke(New MethodInvoker(Sub()
+                    lstFrames.Enabled = True
+                    Button1.Enabled = True
+                    Button2.Enabled = True
+                    CheckBox1.Enabled = True
+                    NumericUpDown1.Enabled = True
+                    btnAnimate.Text = "Animate"
+                    TrackBar1.Enabled = True
+                End Sub))
                 setStatus("Idle.")
                 BackgroundWorker1.Dispose()
                 Exit Sub
@@ -273,9 +297,11 @@ Partial Public Class Form1
 
             i += 1
 
-            ' Encoding starts after both earlier phases, at 2 * listCount/20.
-            XylemProgressBar1.Value = (listCount / 20) + (listCount / 20) + i
-            XylemProgressBar2.Value = i
+            Invoke(New MethodInvoker(Sub()
+                ' Encoding starts after both earlier phases, at 2 * listCount/20.
+                XylemProgressBar1.Value = (listCount / 20) + (listCount / 20) + i
+                XylemProgressBar2.Value = i
+            End Sub))
 
             setStatus("Processing image " & i & "/" & listCount & "...")
             
@@ -287,13 +313,15 @@ Partial Public Class Form1
         gifEncoder.Finish()
 				
 
-        lstFrames.Enabled = True
-        Button1.Enabled = True
-        Button2.Enabled = True
-        CheckBox1.Enabled = True
-        NumericUpDown1.Enabled = True
-        btnAnimate.Text = "Animate"
-        TrackBar1.Enabled = True
+        Invoke(New MethodInvoker(Sub()
+            lstFrames.Enabled = True
+            Button1.Enabled = True
+            Button2.Enabled = True
+            CheckBox1.Enabled = True
+            NumericUpDown1.Enabled = True
+            btnAnimate.Text = "Animate"
+            TrackBar1.Enabled = True
+        End Sub))
 
         setStatus("Idle.")
         BackgroundWorker1.Dispose()

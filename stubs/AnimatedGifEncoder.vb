@@ -21,9 +21,9 @@ Namespace Global.Gif.Components
         ' ImageSharp counts plays: 0 loops forever and 1 plays once.
         Private m_RepeatCount As Integer = 1
 
-        ''' <summary>Opens the output file at once, so a cancelled run can delete it.</summary>
+        ''' <summary>Opens the output file at once. Finish closes it.</summary>
         Public Sub Start(ByVal file As String)
-            m_Stream = New FileStream(file, FileMode.Create, FileAccess.Write, FileShare.ReadWrite Or FileShare.Delete)
+            m_Stream = New FileStream(file, FileMode.Create, FileAccess.Write)
         End Sub
 
         Public Sub SetDelay(ByVal ms As Integer)
@@ -77,6 +77,11 @@ Namespace Global.Gif.Components
 
         ''' <summary>Builds one colour table from every sampled pixel, writes the GIF and closes the file.</summary>
         Public Sub Finish()
+            ' A run cancelled before its first frame has nothing to write.
+            If m_Image Is Nothing Then
+                m_Stream.Close()
+                Return
+            End If
             Dim sampled As New List(Of Rgba32)
             For Each frame As ImageFrame(Of Rgba32) In m_Image.Frames
                 For p As Integer = 0 To m_Width * m_Height - 1 Step m_Sample

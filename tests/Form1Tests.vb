@@ -16,6 +16,8 @@ Public Class Form1Tests
     Private ReadOnly form As New Form1()
 
     Public Sub New()
+        ' As under a debugger, a control touched from the worker thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         form.Show()
     End Sub
 
@@ -124,6 +126,31 @@ Public Class Form1Tests
         AddHandler form.statusLabel.TextChanged, Sub() If form.statusLabel.Text.StartsWith("Processing image 1/") Then form.BackgroundWorker1.CancelAsync()
         RunWorker()
 
+        Assert.False(File.Exists(form.SaveFileDialog1.FileName))
+        Assert.True(form.TrackBar1.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AFrameGoneFromDiskStopsTheRunWithAMessage()
+        Dim gone As String = Frame("2.png", 20, 40, ImageFormat.Png)
+        form.lstFrames.Items.AddRange(New Object() {Frame("1.png", 30, 20, ImageFormat.Png), gone})
+        form.SaveFileDialog1.FileName = Path.Combine(folder, "out.gif")
+        form.TrackBar1.Enabled = False
+        File.Delete(gone)
+
+        ' Closes the error box when it shows.
+        Dim shown As New List(Of String)
+        Using closer As New Timer() With {.Interval = 50, .Enabled = True}
+            AddHandler closer.Tick, Sub()
+                                        For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form).ToList()
+                                            shown.Add(box.Text)
+                                            box.Close()
+                                        Next
+                                    End Sub
+            RunWorker()
+        End Using
+
+        Assert.Equal({"Error"}, shown)
         Assert.False(File.Exists(form.SaveFileDialog1.FileName))
         Assert.True(form.TrackBar1.Enabled)
     End Sub

@@ -57,6 +57,8 @@ Public Class XylemProgressBar
         Dim point As New PointF((sizeToControl.Width - sizeTextF.Width) / 2, (sizeToControl.Height - sizeTextF.Height) / 2)
         Dim rectangle As New RectangleF(point, New SizeF(sizeToControl.Width, sizeToControl.Height))
         g.DrawString(textToDraw, f, textBrush, rectangle, stringFormat)
+        textBrush.Dispose()
+        stringFormat.Dispose()
 
     End Sub
 
@@ -259,37 +261,47 @@ Public Class XylemProgressBar
         ' Draw background
         e.Graphics.SmoothingMode = SmoothingMode.HighSpeed
         ' An angle of 90 degrees runs the gradient from the top colour down to the bottom colour.
-        e.Graphics.FillRectangle(New LinearGradientBrush(New Rectangle(0, 0, Width, Height), m_BackgroundColorTop, m_BackgroundColorEnd, 90.0F), New Rectangle(0, 0, Width, Height))
+        Using backgroundBrush As New LinearGradientBrush(New Rectangle(0, 0, Width, Height), m_BackgroundColorTop, m_BackgroundColorEnd, 90.0F)
+            e.Graphics.FillRectangle(backgroundBrush, New Rectangle(0, 0, Width, Height))
+        End Using
 
         ' Draw borders
         e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
         ' One is subtracted because DrawRectangle covers the right and bottom pixel. Without it,
         ' those two edges would fall outside the control.
-        e.Graphics.DrawRectangle(New Pen(m_BorderColor, 1), New Rectangle(0, 0, Width - 1, Height - 1))
+        Using borderPen As New Pen(m_BorderColor, 1)
+            e.Graphics.DrawRectangle(borderPen, New Rectangle(0, 0, Width - 1, Height - 1))
+        End Using
 
         ' Calculate percentage  
         Dim barHeight As Integer = Me.Height - 1
 
         ' The right border pixel is excluded from the fillable width.
         Dim barWidth As Integer = Me.Width - 1  ' Total width        
-        ' The fill is Value's share of MaxValue across the inner width. With Width 448, barWidth
-        ' is 447, and Value 50 of 100 gives 223.5, which Convert.ToInt32 rounds to 224.
-        Dim filledLength As Integer = Convert.ToInt32((barWidth / m_MaxValue) * m_Value)
+        ' The fill is Value's percentage of the range from MinValue to MaxValue, across the inner
+        ' width, and an empty range has none. With Width 448, barWidth is 447, and Value 50 of 0
+        ' to 100 gives 223.5, which Convert.ToInt32 rounds to 224.
+        Dim percent As Decimal = If(m_MaxValue = m_MinValue, 0, ((m_Value - m_MinValue) * 100) / (m_MaxValue - m_MinValue))
+        Dim filledLength As Integer = Convert.ToInt32(barWidth * percent / 100)
 
         e.Graphics.SmoothingMode = SmoothingMode.HighSpeed
 
         ' Draw block
-        e.Graphics.FillRectangle(New LinearGradientBrush(New Rectangle(0, 0, Width, Height), m_BlockColorTop, m_BlockColorEnd, 90.0F), New Rectangle(1, 1, filledLength - 1, barHeight - 1))
+        Using blockBrush As New LinearGradientBrush(New Rectangle(0, 0, Width, Height), m_BlockColorTop, m_BlockColorEnd, 90.0F)
+            e.Graphics.FillRectangle(blockBrush, New Rectangle(1, 1, filledLength - 1, barHeight - 1))
+        End Using
         ' The divider at the fill edge is only drawn while the bar is not full, so a full bar
         ' shows no line next to the right border.
-        If m_Value < m_MaxValue Then e.Graphics.DrawLine(New Pen(m_BorderColor, 1), New Point(filledLength, 1), New Point(filledLength, barHeight - 1))
+        Using dividerPen As New Pen(m_BorderColor, 1)
+            If m_Value < m_MaxValue Then e.Graphics.DrawLine(dividerPen, New Point(filledLength, 1), New Point(filledLength, barHeight - 1))
+        End Using
 
         ' Draw percantage text
         If m_ShowText = True Then
             e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
-            ' The label is Value as a percentage of MaxValue, rounded to two decimals. For
-            ' example, 1 of 3 shows 33.33%.
-            Me.DrawTextToGraphics(e.Graphics, (System.Math.Round(((m_Value * 100) / m_MaxValue), 2) & "%"), New Size(Width - 1, barHeight), m_TextFont, m_TextColor)
+            ' The label is that percentage, rounded to two decimals. For example, 1 of 0 to 3 shows
+            ' 33.33%.
+            Me.DrawTextToGraphics(e.Graphics, (System.Math.Round(percent, 2) & "%"), New Size(Width - 1, barHeight), m_TextFont, m_TextColor)
         End If
 
     End Sub

@@ -244,7 +244,7 @@ Partial Public Class Form1
                 Exit Sub
             End If
 
-            Dim img As Image = img.FromFile(lstFrames.Items(i))
+            Dim img As Image = Image.FromFile(lstFrames.Items(i))
 
             If img.Width > width Then
                 width = img.Width
@@ -292,7 +292,7 @@ Partial Public Class Form1
                 BackgroundWorker1.Dispose()
                 Exit Sub
             End If
-            Dim img As Image = img.FromFile(lstFrames.Items(i))
+            Dim img As Image = Image.FromFile(lstFrames.Items(i))
             gifEncoder.AddFrame(img)
 
             i += 1

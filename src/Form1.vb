@@ -78,15 +78,15 @@ Partial Public Class Form1
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             Dim MyFiles() As String
             MyFiles = e.Data.GetData(DataFormats.FileDrop)
-            For Each files As String In MyFiles
+            For Each file As String In MyFiles
                 ' The extension check ignores case. A rejected file shows its own error while the
                 ' rest of the drop is still added. A file dropped twice becomes two frames.
-                If files.ToString.ToLower.EndsWith(".gif") Or files.ToString.ToLower.EndsWith(".png") Or files.ToString.ToLower.EndsWith(".jpeg") Or files.ToString.ToLower.EndsWith(".jpg") Then
-                    If ImageChecker.IsValidImage(files) And My.Computer.FileSystem.FileExists(files) Then
-                        lstFrames.Items.Add(files)
+                If file.ToLower.EndsWith(".gif") Or file.ToLower.EndsWith(".png") Or file.ToLower.EndsWith(".jpeg") Or file.ToLower.EndsWith(".jpg") Then
+                    If ImageChecker.IsValidImage(file) And My.Computer.FileSystem.FileExists(file) Then
+                        lstFrames.Items.Add(file)
                     End If
                 Else
-					MsgBox("Could not add " & files & "." & vbCrLf & "Invalid file format." & vbCrLf & "Please drop only GIF, PNG, JPEG or JPG files.", MsgBoxStyle.Critical, "Error")
+					MsgBox("Could not add " & file & "." & vbCrLf & "Invalid file format." & vbCrLf & "Please drop only GIF, PNG, JPEG or JPG files.", MsgBoxStyle.Critical, "Error")
                 End If
             Next
             refreshLabel()

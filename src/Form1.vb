@@ -153,7 +153,7 @@ Partial Public Class Form1
         gifEncoder.SetDelay(NumericUpDown1.Value)
         ' The encoder treats smaller numbers as finer colour sampling, so the slider is inverted.
         ' The slider runs 0 to 16 and defaults to 8: slider 8 gives 8, and slider 12 gives 4.
-        gifEncoder.SetQuality(16 - TrackBar1.Value)
+        gifEncoder.SetQuality(TrackBar1.Maximum - TrackBar1.Value)
         setStatus("Setting parameters...")
 
         Dim listCount As Integer = lstFrames.Items.Count

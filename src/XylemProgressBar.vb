@@ -296,7 +296,7 @@ Public Class XylemProgressBar
             If m_Value < m_MaxValue Then e.Graphics.DrawLine(dividerPen, New Point(filledLength, 1), New Point(filledLength, barHeight - 1))
         End Using
 
-        ' Draw percantage text
+        ' Draw percentage text
         If m_ShowText = True Then
             e.Graphics.SmoothingMode = SmoothingMode.AntiAlias
             ' The label is that percentage, rounded to two decimals. For example, 1 of 0 to 3 shows
